@@ -406,7 +406,7 @@ Public Class Maintenance
                 End If
 
                 '  Refresh.
-                LoadReportRecipients()
+                BeginInvoke(New MethodInvoker(AddressOf LoadReportRecipients))
 
             End If
 
@@ -463,7 +463,7 @@ Public Class Maintenance
                 End If
 
                 '  Refresh.
-                LoadTargets()
+                BeginInvoke(New MethodInvoker(AddressOf LoadTargets))
 
             End If
 

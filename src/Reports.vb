@@ -359,6 +359,8 @@ Public Class Reports
             If rowIndex > -1 Then
                 dgvReports.CurrentCell = dgvReports.Rows(rowIndex).Cells(4)
                 dgvReports_SelectionChanged(Nothing, Nothing)
+            Else
+                dgvReports.CurrentCell = Nothing
             End If
 
         Catch ex As Exception
