@@ -513,7 +513,23 @@ Public Class Maintenance
 
     End Sub
 
-    Private Sub cmbIntervalType_TextChanged(sender As System.Object, e As System.EventArgs) Handles cmbIntervalType.TextChanged
+    ''' <summary>
+    ''' Mono's grid removes the selected row on the Delete key without making it the current row and
+    ''' without raising UserDeletingRow and UserDeletedRow, so the key raises them here as Windows
+    ''' does. The reload that follows leaves no row selected for the grid's own removal.
+    ''' </summary>
+    Private Sub dgvReportRecipients_KeyDown(sender As Object, e As KeyEventArgs) Handles dgvReportRecipients.KeyDown
+
+        If e.KeyCode = Keys.Delete AndAlso dgvReportRecipients.SelectedRows.Count = 1 Then
+            Dim row = dgvReportRecipients.SelectedRows(0)
+            dgvReportRecipients.CurrentCell = row.Cells(1)
+            dgvReportRecipients_UserDeletingRow(sender, New DataGridViewRowCancelEventArgs(row))
+            dgvReportRecipients_UserDeletedRow(sender, New DataGridViewRowEventArgs(row))
+        End If
+
+    End Sub
+
+    Private Sub cmbIntervalType_TextChanged(sender As System.Object, e As System.EventArgs) Handles cmbIntervalType.TextChanged, cmbIntervalType.SelectedIndexChanged
 
         ' Every Time fixes the interval at 1 and locks the box, matching the value that btnAdd
         ' saves.

@@ -62,18 +62,20 @@ Namespace System.Windows.Forms.DataVisualization.Charting
 
         Private Sub DrawPie(g As Graphics, s As Series, area As Rectangle)
             Dim total = s.Points.Sum(Function(p) Math.Abs(p.YValues(0)))
+            Dim sweeps = s.Points.Select(Function(p) If(total = 0, 0, CSng(Math.Abs(p.YValues(0)) / total * 360))).ToList
             Dim start = -90.0F
-            For Each p In s.Points
-                Dim sweep = If(total = 0, 0, CSng(Math.Abs(p.YValues(0)) / total * 360))
-                If sweep > 0 Then
-                    g.FillPie(New SolidBrush(s.Color), area, start, sweep)
-                    g.DrawPie(New Pen(s.BorderColor), area, start, sweep)
-                End If
-                Dim middle = (start + sweep / 2) * Math.PI / 180
-                Dim text = p.AxisLabel & If(s.IsValueShownAsLabel, ": " & p.YValues(0), "")
+            For Each sweep In sweeps.Where(Function(angle) angle > 0)
+                g.FillPie(New SolidBrush(s.Color), area, start, sweep)
+                g.DrawPie(New Pen(s.BorderColor), area, start, sweep)
+                start += sweep
+            Next
+            start = -90.0F
+            For i = 0 To s.Points.Count - 1
+                Dim middle = (start + sweeps(i) / 2) * Math.PI / 180
+                Dim text = s.Points(i).AxisLabel & If(s.IsValueShownAsLabel, ": " & s.Points(i).YValues(0), "")
                 g.DrawString(text, Font, Brushes.Black, CSng(area.Left + area.Width / 2 + Math.Cos(middle) * area.Width / 3),
                              CSng(area.Top + area.Height / 2 + Math.Sin(middle) * area.Height / 3))
-                start += sweep
+                start += sweeps(i)
             Next
         End Sub
 

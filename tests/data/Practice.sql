@@ -30,7 +30,7 @@ INSERT INTO Clinic (BranchID, ClinicDate, Sessions) VALUES
     (1, '2026-02-10 00:00:00', 1), (1, '2026-03-02 00:00:00', 1), (2, '2026-03-02 00:00:00', 0.5),
     (1, '2026-03-03 00:00:00', 1);
 INSERT INTO Target VALUES (1, 1, 'Monthly Sales', 1, 5000, NULL), (2, 1, 'Eye Tests', 0, NULL, 120);
-INSERT INTO ReportRecipient VALUES (1, 1, 1, 1, '2026-04-01 08:00:00', 1, 'M', 0);
+INSERT INTO ReportRecipient VALUES (1, 1, 1, 1, '2026-04-01 08:00:00', 1, 'M', 0), (2, 2, 2, 2, '2026-04-15 18:00:00', 2, 'W', 0);
 INSERT INTO ReportCategory VALUES (100, 'Tests', 1), (101, 'Zero Reports', 1);
 INSERT INTO Report VALUES
     (100, 'CheckEverything', 'Check Everything', 100, '', 1, 0, 0, 0, 0, 0, 1, 0),

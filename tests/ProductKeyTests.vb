@@ -1,0 +1,25 @@
+Public Class ProductKeyTests
+    <Fact>
+    Public Sub ShortKeyAsksForTheKeyLongerKeyIsRefusedAndQuitCancels()
+        Dim result As DialogResult
+        Dim messages = Ui.Run(Sub() result = New ProductKey(False).ShowDialog(),
+                              Sub(dialog)
+                                  Dim key = TryCast(dialog, ProductKey)
+                                  If key Is Nothing Then
+                                      dialog.Close()
+                                      Return
+                                  End If
+                                  key.BeginInvoke(Sub()
+                                                      key.txtProductKey.Text = "ABCDE"
+                                                      key.btnCheckKey.PerformClick()
+                                                      key.txtProductKey.Text = "ABCDE-FGHIJ-KLMNO"
+                                                      key.btnCheckKey.PerformClick()
+                                                      key.btnQuit.PerformClick()
+                                                  End Sub)
+                              End Sub)
+        Assert.Equal(DialogResult.Cancel, result)
+        Assert.Equal(3, messages.Count)
+        Assert.Contains("Please enter your product key.", messages(1))
+        Assert.Contains("Your product key is invalid.", messages(2))
+    End Sub
+End Class
