@@ -405,7 +405,7 @@ Public Class Maintenance
 
                 End If
 
-                '  Refresh.
+                '  Refresh, once the grid has finished committing the edit.
                 BeginInvoke(New MethodInvoker(AddressOf LoadReportRecipients))
 
             End If
@@ -462,7 +462,7 @@ Public Class Maintenance
 
                 End If
 
-                '  Refresh.
+                '  Refresh, once the grid has finished committing the edit.
                 BeginInvoke(New MethodInvoker(AddressOf LoadTargets))
 
             End If

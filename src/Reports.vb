@@ -783,7 +783,7 @@ Public Class Reports
                                 Select Case chkWeek.Text
                                     Case "Week starting"
                                         sqlDA.SelectCommand.Parameters.AddWithValue("@WeekStart", dtpWeek.Value.Date)
-                                        viewerText &= "#@Week#" & dtpWeek.Value.Date.ToString("dd-MMM-yyyy")
+                                        viewerText &= "#@WeekStart#" & dtpWeek.Value.Date.ToString("dd-MMM-yyyy")
                                     Case "Clinic to"
                                         sqlDA.SelectCommand.Parameters.AddWithValue("@ClinicDateTo", dtpWeek.Value.Date)
                                         viewerText &= "#@ClinicDateTo#" & dtpWeek.Value.Date.ToString("dd-MMM-yyyy")

@@ -90,7 +90,9 @@ Public Class ExportTests
         Assert.Equal("$#,##0.00_);[Red]($#,##0.00)", sheets("Branches").Cells("D2").Style.Numberformat.Format)
         Assert.Equal({"Spectacles|350", "Care Plans|50"}, {2, 3}.Select(Function(r) sheets("Product Groups").Cells(r, 1).Value & "|" & sheets("Product Groups").Cells(r, 16).Value))
         Dim chart = CType(sheets("Sales Chart").Drawings.Single, Drawing.Chart.ExcelChart)
-        Assert.Equal({"Monthly Sales", "ColumnClustered", "2", "Month", "Sales", "Right"},
-                     {chart.Title.Text, chart.ChartType.ToString, chart.Series.Count.ToString, chart.XAxis.Title.Text, chart.YAxis.Title.Text, chart.Legend.Position.ToString})
+        Assert.Equal({"Monthly Sales", "ColumnClustered", "Month", "Sales", "Right"},
+                     {chart.Title.Text, chart.ChartType.ToString, chart.XAxis.Title.Text, chart.YAxis.Title.Text, chart.Legend.Position.ToString})
+        Assert.Equal({"'Branches'!$B$2:$Y$2 'Branches'!$B$1:$Y$1", "'Branches'!$B$3:$Y$3 'Branches'!$B$1:$Y$1"},
+                     chart.Series.Cast(Of Drawing.Chart.ExcelChartSerie).Select(Function(s) s.Series & " " & s.XSeries))
     End Sub
 End Class

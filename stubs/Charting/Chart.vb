@@ -85,7 +85,10 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim top = Math.Max(Series.Max(Function(s) If(s.Points.Count = 0, 0, s.Points.Max(Function(p) p.YValues(0)))), 1)
             Dim slot = plot.Width / count, bar = slot / (Series.Count + 1)
             g.DrawLine(Pens.Black, plot.Left, plot.Bottom, plot.Right, plot.Bottom)
-            Dim angle = If(ChartAreas.Count > 0, ChartAreas(0).AxisX.LabelStyle.Angle, 0)
+            ' Labels that would overlap are turned on end, as the real chart's label auto-fit does.
+            Dim axis = If(ChartAreas.Count > 0, ChartAreas(0).AxisX, New Axis)
+            Dim widest = Series.SelectMany(Function(s) s.Points).Select(Function(p) g.MeasureString(p.AxisLabel, Font).Width).DefaultIfEmpty.Max
+            Dim angle = If(axis.IsLabelAutoFit AndAlso widest > slot, -90, axis.LabelStyle.Angle)
             For i = 0 To count - 1
                 For Each s In Series.Where(Function(item) item.Points.Count > i)
                     Dim p = s.Points(i), height = CSng(Math.Max(p.YValues(0), 0) / top * plot.Height)

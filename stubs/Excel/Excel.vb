@@ -191,7 +191,8 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         ''' <summary>
-        ''' A text that reads as a number is stored as that number, as Excel does with typed text.
+        ''' A text that reads as a number is stored as that number, and an empty text empties the cell,
+        ''' as Excel does with typed text.
         ''' </summary>
         Default Public Property Item(rowIndex As Object, Optional columnIndex As Object = Nothing) As Object
             Get
@@ -212,6 +213,8 @@ Namespace Microsoft.Office.Interop.Excel
                 If TypeOf value Is String AndAlso Double.TryParse(CStr(value), Globalization.NumberStyles.Number,
                                                                  Globalization.CultureInfo.CurrentCulture, number) Then
                     value = number
+                ElseIf TypeOf value Is String AndAlso CStr(value) = "" Then
+                    value = Nothing
                 End If
                 CType(Item(rowIndex, columnIndex), Range).Block.Value = value
             End Set
@@ -375,7 +378,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim firsts = If(byRows, {source.FirstRow, source.FirstColumn}, {source.FirstColumn, source.FirstRow})
             Dim lasts = If(byRows, {source.LastRow, source.LastColumn}, {source.LastColumn, source.LastRow})
             Dim cells = Function(line As Integer, fromPlace As Integer, toPlace As Integer) If(byRows,
-                owner.Sheet.Cells(line, fromPlace, line, toPlace), owner.Sheet.Cells(fromPlace, line, toPlace, line))
+                source.Owner.Sheet.Cells(line, fromPlace, line, toPlace), source.Owner.Sheet.Cells(fromPlace, line, toPlace, line))
             For line = firsts(0) + 1 To lasts(0)
                 Dim serie = drawn.Series.Add(cells(line, firsts(1) + 1, lasts(1)), cells(firsts(0), firsts(1) + 1, lasts(1)))
                 serie.HeaderAddress = cells(line, firsts(1), firsts(1))
