@@ -90,7 +90,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim widest = Series.SelectMany(Function(s) s.Points).Select(Function(p) g.MeasureString(p.AxisLabel, Font).Width).DefaultIfEmpty.Max
             Dim angle = If(axis.IsLabelAutoFit AndAlso widest > slot, -90, axis.LabelStyle.Angle)
             For i = 0 To count - 1
-                For Each s In Series.Where(Function(item) item.Points.Count > i)
+                Dim index = i
+                For Each s In Series.Where(Function(item) item.Points.Count > index)
                     Dim p = s.Points(i), height = CSng(Math.Max(p.YValues(0), 0) / top * plot.Height)
                     Dim column = New RectangleF(CSng(plot.Left + i * slot + (Series.IndexOf(s) + 0.5) * bar), plot.Bottom - height, CSng(bar), height)
                     g.FillRectangle(New SolidBrush(s.Color), column)
@@ -100,7 +101,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Dim state = g.Save()
                 g.TranslateTransform(CSng(plot.Left + i * slot + slot / 2), plot.Bottom + 4)
                 g.RotateTransform(angle)
-                Dim label = Series.First(Function(s) s.Points.Count > i).Points(i).AxisLabel
+                Dim label = Series.First(Function(s) s.Points.Count > index).Points(i).AxisLabel
                 g.DrawString(label, Font, Brushes.Black, If(angle < 0, -g.MeasureString(label, Font).Width, 0), 0)
                 g.Restore(state)
             Next

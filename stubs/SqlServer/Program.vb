@@ -50,7 +50,7 @@ Module Program
                     For Each block In Regex.Split(IO.File.ReadAllText(scripts(name)), "^\s*GO\s*$", RegexOptions.Multiline Or RegexOptions.IgnoreCase)
                         Dim procedure = Regex.Match(block, "^\s*CREATE\s+PROCEDURE\s+(\w+)(.*?)^\s*AS\s*$(.*)", RegexOptions.Singleline Or RegexOptions.Multiline Or RegexOptions.IgnoreCase)
                         If procedure.Success Then
-                            Execute(db, "INSERT INTO StandInProcedures VALUES (@n, @p, @b)",
+                            Execute(db, "INSERT INTO StandInProcedures VALUES (@0, @1, @2)",
                                     procedure.Groups(1).Value, procedure.Groups(2).Value, procedure.Groups(3).Value)
                         ElseIf block.Trim <> "" Then
                             Execute(db, block)
@@ -69,8 +69,8 @@ Module Program
     Private Sub Execute(db As SqliteConnection, sql As String, ParamArray values As Object())
         Using command = db.CreateCommand()
             command.CommandText = sql
-            For Each name In {"@n", "@p", "@b"}.Take(values.Length)
-                command.Parameters.AddWithValue(name, values(command.Parameters.Count))
+            For i = 0 To values.Length - 1
+                command.Parameters.AddWithValue("@" & i, values(i))
             Next
             command.ExecuteNonQuery()
         End Using
