@@ -10,6 +10,12 @@ Public Class Maintenance
     '  Variables
     Dim doUpdate As Boolean = False
     ''' <summary>
+    ''' True from the start of a grid edit until the grid has finished ending it. Mono's grid moves
+    ''' the focus out of the page and back while it ends an edit, so the pages' Enter reloads wait
+    ''' until then rather than rebuild the rows under it.
+    ''' </summary>
+    Dim editing As Boolean = False
+    ''' <summary>
     ''' These tables are kept at form level because the combo boxes stay bound to them after Load.
     ''' They are disposed when the form closes.
     ''' </summary>
@@ -97,13 +103,35 @@ Public Class Maintenance
     ''' </summary>
     Private Sub tbpEmailReports_Enter(sender As Object, e As System.EventArgs) Handles tbpEmailReports.Enter
 
-        LoadReportRecipients()
+        If editing Then ReloadLater(AddressOf LoadReportRecipients) Else LoadReportRecipients()
 
     End Sub
 
     Private Sub tbpTargets_Enter(sender As Object, e As System.EventArgs) Handles tbpTargets.Enter
 
-        LoadTargets()
+        If editing Then ReloadLater(AddressOf LoadTargets) Else LoadTargets()
+
+    End Sub
+
+    ''' <summary>
+    ''' Runs a reload once the grid has finished its own handling of the key or click, unless the
+    ''' form has closed by then.
+    ''' </summary>
+    Private Sub ReloadLater(reload As MethodInvoker)
+
+        BeginInvoke(New MethodInvoker(Sub() If Not IsDisposed Then reload()))
+
+    End Sub
+
+    Private Sub Grid_CellBeginEdit(sender As Object, e As DataGridViewCellCancelEventArgs) Handles dgvReportRecipients.CellBeginEdit, dgvTargets.CellBeginEdit
+
+        editing = True
+
+    End Sub
+
+    Private Sub Grid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles dgvReportRecipients.CellEndEdit, dgvTargets.CellEndEdit
+
+        BeginInvoke(New MethodInvoker(Sub() editing = False))
 
     End Sub
 
@@ -406,7 +434,7 @@ Public Class Maintenance
                 End If
 
                 '  Refresh, once the grid has finished committing the edit.
-                BeginInvoke(New MethodInvoker(AddressOf LoadReportRecipients))
+                ReloadLater(AddressOf LoadReportRecipients)
 
             End If
 
@@ -463,7 +491,7 @@ Public Class Maintenance
                 End If
 
                 '  Refresh, once the grid has finished committing the edit.
-                BeginInvoke(New MethodInvoker(AddressOf LoadTargets))
+                ReloadLater(AddressOf LoadTargets)
 
             End If
 

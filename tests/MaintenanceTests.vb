@@ -20,14 +20,15 @@ Public Class MaintenanceTests
     End Function
 
     ''' <summary>
-    ''' Types into a cell as a user does, and leaves the cell.
+    ''' Types into a cell as a user does, and commits it with the key, Enter or Tab, through the
+    ''' grid's own key handling.
     ''' </summary>
-    Private Shared Sub Edit(grid As DataGridView, row As Integer, column As Integer, text As String)
+    Private Shared Sub Edit(grid As DataGridView, row As Integer, column As Integer, text As String, key As Keys)
         grid.Focus()
         grid.CurrentCell = grid.Rows(row).Cells(column)
         grid.BeginEdit(True)
         If TypeOf grid.EditingControl Is ComboBox Then CType(grid.EditingControl, ComboBox).SelectedItem = text Else grid.EditingControl.Text = text
-        grid.EndEdit()
+        GetType(DataGridView).GetMethod("ProcessDialogKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {key})
         Settle()
     End Sub
 
@@ -104,13 +105,16 @@ Public Class MaintenanceTests
         Dim messages = Ui.Run(Sub()
                                   Dim m = Open()
                                   Dim grid = m.dgvReportRecipients
-                                  Edit(grid, 0, 4, "02-Jun-2026 07:15")
-                                  Edit(grid, 0, 5, "3")
-                                  Edit(grid, 0, 6, "Weeks")
+                                  Edit(grid, 0, 4, "02-Jun-2026 07:15", Keys.Enter)
+                                  Edit(grid, 0, 5, "3", Keys.Tab)
+                                  Edit(grid, 0, 6, "Weeks", Keys.Enter)
                                   Assert.Equal("1|Monthly Sales|Alice Admin|Bath|02-Jun-2026 07:15:00|3|Weeks", Shown(grid)(0))
                                   Assert.Equal("1|1|1|2026-06-02 07:15|3|W|False", Recipients()(0))
-                                  Edit(grid, 0, 5, "often")
+                                  Edit(grid, 0, 5, "often", Keys.Tab)
+                                  m.tcMaintenance.Focus()
+                                  grid.Focus()
                                   grid.Rows(1).Selected = True
+                                  Settle()
                                   GetType(DataGridView).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
                                       Invoke(grid, {New KeyEventArgs(Keys.Delete)})
                                   Settle()
@@ -129,12 +133,18 @@ Public Class MaintenanceTests
                                   m.dgvTargets.Focus()
                                   Settle()
                                   Assert.Equal({"2|Bath|Eye Tests|120|False", "1|Bath|Monthly Sales|£5000.00|True"}, Shown(m.dgvTargets))
-                                  Edit(m.dgvTargets, 1, 3, "£6250.5")
-                                  Edit(m.dgvTargets, 0, 3, "150")
-                                  Edit(m.dgvTargets, 0, 3, "lots")
+                                  Edit(m.dgvTargets, 1, 3, "£6250.5", Keys.Enter)
+                                  Edit(m.dgvTargets, 0, 3, "150", Keys.Enter)
+                                  Edit(m.dgvTargets, 0, 3, "lots", Keys.Tab)
                                   Assert.Equal({"2|Bath|Eye Tests|150|False", "1|Bath|Monthly Sales|£6250.50|True"}, Shown(m.dgvTargets))
+                                  m.dgvTargets.CurrentCell = m.dgvTargets.Rows(0).Cells(3)
+                                  m.dgvTargets.BeginEdit(True)
+                                  m.dgvTargets.EditingControl.Text = "175"
+                                  m.btnClose.Focus()
+                                  m.btnClose.PerformClick()
+                                  Settle()
                               End Sub)
         Assert.Equal({"Please enter a valid amount."}, messages)
-        Assert.Equal({"1|6250.5000|", "2||150"}, Saved("SELECT TargetID, AmountMoney, AmountInt FROM Target ORDER BY TargetID"))
+        Assert.Equal({"1|6250.5000|", "2||175"}, Saved("SELECT TargetID, AmountMoney, AmountInt FROM Target ORDER BY TargetID"))
     End Sub
 End Class

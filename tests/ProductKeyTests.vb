@@ -1,6 +1,7 @@
 Public Class ProductKeyTests
     <Fact>
     Public Sub ShortKeyAsksForTheKeyLongerKeyIsRefusedAndQuitCancels()
+        Database.Load()
         Dim result As DialogResult
         Dim messages = Ui.Run(Sub() result = New ProductKey(False).ShowDialog(),
                               Sub(dialog)
