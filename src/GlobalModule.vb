@@ -824,7 +824,7 @@ Module GlobalModule
 
 
                 End Select
-                If IsNothing(gCShade) Then
+                If gCShade.IsEmpty Then
                     gCShade = GetShadedColour(gCBack, 10)
                 End If
                 Dim gCSelectionColor As Color = GetSelectionColour(gCBack)
@@ -1029,9 +1029,9 @@ Module GlobalModule
                             ElseIf TypeOf myCtr Is TabControl Then
                                 Dim ctrlTag As String
                                 For Each pg As TabPage In CType(myCtr, TabControl).TabPages
-                                    If Not IsNothing(pg.Tag) Then ctrlTag = CType(pg.Tag, String)
+                                    ctrlTag = Nz(pg.Tag, "")
                                     For Each ctr As Control In pg.Controls
-                                        If Not IsNothing(ctr.Tag) Then ctrlTag = CType(ctr.Tag, String)
+                                        ctrlTag = Nz(ctr.Tag, Nz(pg.Tag, ""))
 
                                         If ctrlTag = "" Then
                                             ControlColour(ctr, childForm, If(ctrlTag = "", parentTag, ctrlTag))

@@ -67,7 +67,7 @@ Public Class MyMessageBox
                             If item.Length > 1 Then item = Mid(item, 2) : Else item = ""
                         Else
                             stringLines(lineCounter) &= Mid(item, 1, InStr(item, vbLf) - 1) & " "
-                            If item.Length > InStr(item, vbLf) + 1 Then item = Mid(item, InStr(item, vbLf) + 1) : Else item = ""
+                            If item.Length > InStr(item, vbLf) Then item = Mid(item, InStr(item, vbLf) + 1) : Else item = ""
                         End If
 
                         lineCounter += 1

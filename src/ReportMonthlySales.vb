@@ -144,10 +144,8 @@ Public Class ReportMonthlySales
             ' col is reused as the day number. Day n goes on grid row n + 2, so day 31 ends on row
             ' 33 of the 40 rows added.
             For col = 1 To nbrdays
-                ' Day, abbreviated month name and year are joined, e.g. "5-Mar2024", and parsed by
-                ' CDate with the current culture. A similar string is rebuilt for each date match
-                ' below.
-                Dim d As Date = CDate(col & "-" & New Date(2000, month, 1).ToString("MMM") & year)
+                ' The day's date; each date match below compares with the date of a row's day.
+                Dim d As Date = New Date(year, month, col)
                 ' Sunday rows get no day number in column 2, so no sale or clinic count dated on a
                 ' Sunday can match a grid row. The row instead holds the weekly total of the days
                 ' above it.
@@ -162,7 +160,8 @@ Public Class ReportMonthlySales
 
             Dim prevbrch As String = ""
             Dim clientbrch As Integer = 0
-            Dim maxrow As Integer = 0
+            ' The last day's row, so Month Total and YTD sit below the whole month.
+            Dim maxrow As Integer = nbrdays + 2
             For Each row As DataRow In dt.Rows
                 ' The branch column is looked up again only when BranchName differs from the
                 ' previous row's.
@@ -180,7 +179,7 @@ Public Class ReportMonthlySales
 
                 For Each gridrow As DataGridViewRow In dgvReport.Rows
                     If Not IsNothing(gridrow.Cells(2).Value) Then
-                        If CDate(row("TransDate")) = CDate(gridrow.Cells(2).Value.ToString & New Date(2000, month, 1).ToString("MMM") & year) Then
+                        If CDate(row("TransDate")) = New Date(year, month, CInt(gridrow.Cells(2).Value)) Then
                             If currencySymbol = "" Then
                                 currencySymbol = row("CurrencySymbol").ToString
                             End If
@@ -226,9 +225,7 @@ Public Class ReportMonthlySales
                 Next
             Next
             grandtotal = 0
-            ' Month Total and YTD sit two and three rows below the last row that received a sale,
-            ' not below the last day of the month. With no sales, maxrow stays 0 and they land on
-            ' rows 2 and 3.
+            ' Month Total and YTD sit two and three rows below the last day of the month.
             dgvReport.Rows(maxrow + 2).Cells(1).Value = "Month Total"
             dgvReport.Rows(maxrow + 3).Cells(1).Value = "YTD"
             dgvReport.Rows(maxrow + 2).Cells(1).Style.BackColor = Color.LightBlue
@@ -260,7 +257,7 @@ Public Class ReportMonthlySales
                                 ' Only rows with ThisMonth = 1 are placed on days. Other rows
                                 ' still zero-fill the empty day cells they pass.
                                 If IsNumeric(gridrow.Cells(2).Value) And row("ThisMonth") = 1 Then
-                                    If CDate(row("ClinicDate")) = CDate(gridrow.Cells(2).Value.ToString & New Date(2000, month, 1).ToString("MMM") & year) Then
+                                    If CDate(row("ClinicDate")) = New Date(year, month, CInt(gridrow.Cells(2).Value)) Then
                                         gridrow.Cells(clinictotals).Value = FormatNumber(row("ClinicCount"), 1)
                                         Exit For
                                     End If
@@ -320,8 +317,8 @@ Public Class ReportMonthlySales
                     If dgvReport.Rows(1).Cells(gridcol.Index).Value = "Clinics" Then
                         Dim totalclinics As Decimal = 0
                         For Each row As DataRow In dt2.Rows
+                            If DatePart("m", CDate(row("ClinicDate"))) > month Or DatePart("yyyy", CDate(row("ClinicDate"))) > year Then Exit For
                             totalclinics += CDec(row("ClinicCount"))
-                            If DatePart("m", CDate(row("ClinicDate"))) > month Or DatePart("y", CDate(row("ClinicDate"))) > year Then Exit For
                         Next
                         dgvReport.Rows(maxrow + 3).Cells(gridcol.Index).Value = FormatNumber(totalclinics, 1)
                     Else
@@ -363,11 +360,11 @@ Public Class ReportMonthlySales
     End Sub
 
     Private Sub btnExport_Click(sender As Object, e As EventArgs) Handles btnExport.Click
+        Dim ap As Excel.Application
+        Dim wb As Excel.Workbook
+        Dim ws As Excel.Worksheet
         Try
             If dgvReport.Rows.Count > 0 Then
-                Dim ap As Excel.Application
-                Dim wb As Excel.Workbook
-                Dim ws As Excel.Worksheet
                 Dim missing As Object = System.Reflection.Missing.Value
 
                 ap = New Excel.Application
@@ -413,7 +410,7 @@ Public Class ReportMonthlySales
                 End If
 
                 ' The workbook is closed and Excel quit before the COM references are released.
-                wb.Close()
+                wb.Close(False)
                 ap.Quit()
 
                 releaseObject(ap)
@@ -427,11 +424,15 @@ Public Class ReportMonthlySales
                 MessageBox.Show("This report has no data to export.", "No Rows to Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
+            ' An export that stops part way still closes its workbook unsaved and quits Excel.
+            If wb IsNot Nothing Then wb.Close(False)
+            If ap IsNot Nothing Then ap.Quit()
+            releaseObject(ap) : releaseObject(wb) : releaseObject(ws)
             MessageBox.Show("An unexpected error occurred when attempting to export the report. Please try again, or if the error persists, contact " & distributor & " for assistance." & vbLf & vbLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
-    Private Sub releaseObject(ByVal obj As Object)
+    Private Sub releaseObject(ByRef obj As Object)
         Try
             System.Runtime.InteropServices.Marshal.ReleaseComObject(obj)
             obj = Nothing

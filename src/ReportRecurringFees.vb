@@ -73,7 +73,7 @@ Public Class ReportRecurringFees
 
             Dim j As Integer = 0
             Dim work As New Date
-            work = "01-Jan-" & year
+            work = New Date(year, 1, 1)
 
             ' Stepping by products + 1 lands on the first column of each month. With 3 products
             ' and 49 columns this visits 1, 5, ..., 45, which is 12 months.
@@ -202,11 +202,11 @@ Public Class ReportRecurringFees
     End Sub
 
     Private Sub btnExport_Click(sender As Object, e As EventArgs) Handles btnExport.Click
+        Dim oExcel As Excel.Application
+        Dim oBook As Excel.Workbook
+        Dim oSheet As Excel.Worksheet
         Try
             Dim oMissing As Object = System.Reflection.Missing.Value
-            Dim oExcel As Excel.Application
-            Dim oBook As Excel.Workbook
-            Dim oSheet As Excel.Worksheet
 
             oExcel = New Microsoft.Office.Interop.Excel.Application
             oBook = oExcel.Workbooks.Add(oMissing)
@@ -263,7 +263,7 @@ Public Class ReportRecurringFees
 
             ' Quit Excel before releasing the COM wrappers so .NET references do not keep the
             ' process alive.
-            oBook.Close()
+            oBook.Close(False)
             oExcel.Quit()
 
             releaseObject(oExcel)
@@ -276,12 +276,16 @@ Public Class ReportRecurringFees
             End If
 
         Catch ex As Exception
+            ' An export that stops part way still closes its workbook unsaved and quits Excel.
+            If oBook IsNot Nothing Then oBook.Close(False)
+            If oExcel IsNot Nothing Then oExcel.Quit()
+            releaseObject(oExcel) : releaseObject(oBook) : releaseObject(oSheet)
             MessageBox.Show("An unexpected error occurred when attempting to export the report. Please try again, or if the error persists, contact " & distributor & " for assistance." & vbLf & vbLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
 
     End Sub
 
-    Private Sub releaseObject(ByVal obj As Object)
+    Private Sub releaseObject(ByRef obj As Object)
         Try
             System.Runtime.InteropServices.Marshal.ReleaseComObject(obj)
             obj = Nothing

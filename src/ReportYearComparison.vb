@@ -875,10 +875,11 @@ Public Class ReportYearComparison
     ''' filled them.
     ''' </summary>
     Private Sub btnExport_Click(sender As Object, e As EventArgs) Handles btnExport.Click
+        Dim excelapp As Excel.Application
+        Dim excelappworkbooks As Excel.Workbook
         Try
             Dim missing As Object = System.Reflection.Missing.Value
-            Dim excelapp As New Excel.Application
-            Dim excelappworkbooks As Excel.Workbook
+            excelapp = New Excel.Application
             excelappworkbooks = excelapp.Workbooks.Add(missing)
 
             ' Repeated once so that a workbook created with one or two sheets ends up with at
@@ -906,11 +907,11 @@ Public Class ReportYearComparison
                     If Not IsNothing(dgvReport1(c, r).Value) Then
                         ' The grid indexer is (column, row) and 0-based, while Excel Cells is
                         ' (row, column) and 1-based. The symbol is stripped so that Excel can
-                        ' store the value as a number. The header row and the name column are left
-                        ' without a number format.
+                        ' store the value as a number, and put back by the number format. The header
+                        ' row and the name column are left without a number format.
                         shtBranches.Cells(r + 1, c + 1) = dgvReport1(c, r).Value.ToString.Replace(currencySymbol, "")
                         If c > 0 And r > 0 Then
-                            shtBranches.Cells(r + 1, c + 1).NumberFormat = "$#,##0.00_);[Red]($#,##0.00)"
+                            shtBranches.Cells(r + 1, c + 1).NumberFormat = currencySymbol & "#,##0.00_);[Red](" & currencySymbol & "#,##0.00)"
                         End If
                     End If
                 Next
@@ -948,7 +949,7 @@ Public Class ReportYearComparison
                     If Not IsNothing(dgvReport2(c, r).Value) Then
                         shtProductGroups.Cells(r + 1, c + 1) = dgvReport2(c, r).Value.ToString.Replace(currencySymbol, "")
                         If c > 0 And r > 0 Then
-                            shtProductGroups.Cells(r + 1, c + 1).NumberFormat = "$#,##0.00_);[Red]($#,##0.00)"
+                            shtProductGroups.Cells(r + 1, c + 1).NumberFormat = currencySymbol & "#,##0.00_);[Red](" & currencySymbol & "#,##0.00)"
                         End If
                     End If
                 Next
@@ -995,7 +996,7 @@ Public Class ReportYearComparison
                 saved = True
             End If
             ' The workbook is closed and Excel quits whether or not the user saved.
-            excelappworkbooks.Close()
+            excelappworkbooks.Close(False)
             excelapp.Quit()
 
             releaseObject(excelapp)
@@ -1009,16 +1010,20 @@ Public Class ReportYearComparison
                 System.Diagnostics.Process.Start(sfdReport.FileName)
             End If
         Catch ex As Exception
+            ' An export that stops part way still closes its workbook unsaved and quits Excel.
+            If excelappworkbooks IsNot Nothing Then excelappworkbooks.Close(False)
+            If excelapp IsNot Nothing Then excelapp.Quit()
+            releaseObject(excelapp) : releaseObject(excelappworkbooks)
             MessageBox.Show("An unexpected error occurred when attempting to export the report. Please try again, or if the error persists, contact " & distributor & " for assistance." _
                             & vbLf & vbLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
     ''' <summary>
-    ''' Releases one Excel COM reference. Any failure is swallowed so that the remaining releases in
-    ''' btnExport_Click still run, and GC.Collect runs after every call.
+    ''' Releases one Excel COM reference and clears the caller's variable. Any failure is swallowed so
+    ''' that the remaining releases in btnExport_Click still run, and GC.Collect runs after every call.
     ''' </summary>
-    Private Sub releaseObject(ByVal obj As Object)
+    Private Sub releaseObject(ByRef obj As Object)
         Try
             System.Runtime.InteropServices.Marshal.ReleaseComObject(obj)
             obj = Nothing

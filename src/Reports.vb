@@ -88,7 +88,7 @@ Public Class Reports
             sqlDA.SelectCommand.Connection.Open()
             sqlDA.Fill(miscValuesTable)
             sqlDA.SelectCommand.Connection.Close()
-            CSVPath = miscValuesTable.Rows(0)(0).ToString
+            If miscValuesTable.Rows.Count > 0 Then CSVPath = miscValuesTable.Rows(0)(0).ToString
             miscValuesTable.Dispose()
 
             ' Check that the CSVPath has been configured.
@@ -941,7 +941,7 @@ Public Class Reports
                                     If CBool(dgvReports.CurrentRow.Cells(10).Value) Then
                                         CreateCSV(r.Item("UserFriendlyName").ToString, reportDataTable, minDate)
                                     Else
-                                        Dim twinningGridView As New Viewer(dgvReports.CurrentRow.Cells(4).Value.ToString, reportDataTable, colorsTable, relationshipsTable,
+                                        Dim twinningGridView As New Viewer(r.Item("UserFriendlyName").ToString, reportDataTable, colorsTable, relationshipsTable,
                                                                            Me.Left + Me.Width + CInt(r.Item("Left")), Me.Top + CInt(r.Item("Top")), viewerText,
                                                                            CInt(r.Item("Height")), CInt(r.Item("Width")))
                                         twinningGridView.Show()
@@ -1164,7 +1164,12 @@ Public Class Reports
         For Each row In reportTable.Rows
             For Each col In reportTable.Columns
                 If col.ColumnName <> "OrderBy" And col.ColumnName <> "Highlight" Then
-                    csvLine &= row.Item(col).ToString & ","
+                    ' A value holding a comma, quote or line break is quoted, its quotes doubled.
+                    If row.Item(col).ToString.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) > -1 Then
+                        csvLine &= """" & row.Item(col).ToString.Replace("""", """""") & ""","
+                    Else
+                        csvLine &= row.Item(col).ToString & ","
+                    End If
                 End If
             Next
             csvLine = csvLine.TrimEnd(","c)

@@ -221,8 +221,6 @@ Public Class Viewer
                 'Set headings on spreadsheet (sets columns)
                 'If column is hidden/invisible, don't add for export. Track its position instead
                 Dim lastVisibleColumn As Integer = 0
-                ' Only the position of the last hidden column is remembered. Earlier hidden
-                ' columns keep their empty Excel column.
                 For j = 0 To dgvReport.ColumnCount - 1
                     If dgvReport.Columns(j).Visible Then
                         ' Excel column j + 1 mirrors grid column j, so hidden columns leave an
@@ -260,13 +258,15 @@ Public Class Viewer
                         End If
                     Next
                 Next
-                'Delete invisible column from export
+                'Delete invisible columns from export
                 If lastVisibleColumn > 0 Then
                     ' The deletion runs after all cells are written, because removing a column
                     ' shifts every later column left by one and would break the j + 1 mapping used
-                    ' above.
-                    objSheet.Range(objSheet.Cells(1, lastVisibleColumn), objSheet.Cells(1, lastVisibleColumn)).
-                        EntireColumn.Delete()
+                    ' above. For the same reason the last hidden column goes first.
+                    For Each hidden In dgvReport.Columns.Cast(Of DataGridViewColumn).Where(Function(c) Not c.Visible).Reverse()
+                        objSheet.Range(objSheet.Cells(1, hidden.Index + 1), objSheet.Cells(1, hidden.Index + 1)).
+                            EntireColumn.Delete()
+                    Next
                 End If
                 'Resize columns to size with text
                 objSheet.Range(objSheet.Cells(1, 1), objSheet.Cells(1, j)).EntireColumn.AutoFit()
@@ -288,7 +288,7 @@ Public Class Viewer
                 End If
 
                 'Close Excel and all objects used
-                objBook.Close()
+                objBook.Close(False)
                 ' Quit comes before the releases, so the instance is shut down while its objects
                 ' are still referenced here.
                 objApp.Quit()
@@ -304,20 +304,24 @@ Public Class Viewer
                 MessageBox.Show("This report has no data to export.", "No Rows to Export", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
+            ' An export that stops part way still closes its workbook unsaved and quits Excel.
+            If objBook IsNot Nothing Then objBook.Close(False)
+            If objApp IsNot Nothing Then objApp.Quit()
+            releaseObject(objApp) : releaseObject(objBook) : releaseObject(objSheet)
             MessageBox.Show("An unexpected error occurred when attempting to export the report. " &
                             "Please try again, or if the error persists, contact " & distributor & " for assistance." &
                             vbLf & vbLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
-    Private Sub releaseObject(ByVal obj As Object)
+    Private Sub releaseObject(ByRef obj As Object)
         'releaseObject() subroutine
         'Releases Excel objects when they are no longer needed
         Try
             ' ReleaseComObject drops this wrapper's reference to the COM object.
             System.Runtime.InteropServices.Marshal.ReleaseComObject(obj)
-            ' Setting obj to Nothing only clears this ByVal parameter; the caller's variables
-            ' still hold their references.
+            ' Setting obj to Nothing clears the caller's variable, so a failed export releases
+            ' only what is still held.
             obj = Nothing
         Catch ex As Exception
             obj = Nothing

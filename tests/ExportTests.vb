@@ -63,7 +63,7 @@ Public Class ExportTests
         Dim sheet = workbook.Workbook.Worksheets("Sheet1")
         Assert.Equal({"|March||Bath||Bristol||Group Totals||Clinics||Sales per Clinic|",
                       "|Mon|2|£150.00||£80.00||£230.00||1.5||£153.33|",
-                      "|Month Total|12|£285.00||£115.00||£400.00||2.5||£160.00|"}, {3, 6, 16}.Select(Function(r) Row(sheet, r, 13)))
+                      "|Month Total||£285.00||£115.00||£400.00||2.5||£160.00|"}, {3, 6, 37}.Select(Function(r) Row(sheet, r, 13)))
     End Sub
 
     <Fact>
@@ -87,7 +87,7 @@ Public Class ExportTests
         Dim sheets = workbook.Workbook.Worksheets
         Assert.Equal({"Branches", "Product Groups", "Sales Chart"}, sheets.Select(Function(s) s.Name))
         Assert.Equal({"|JAN 2025|FEB 2025|MAR 2025", "Bath|0|0|90", "Bristol|0|0|0", "|0|0|90"}, {1, 2, 3, 4}.Select(Function(r) Row(sheets("Branches"), r, 4)))
-        Assert.Equal("$#,##0.00_);[Red]($#,##0.00)", sheets("Branches").Cells("D2").Style.Numberformat.Format)
+        Assert.Equal("£#,##0.00_);[Red](£#,##0.00)", sheets("Branches").Cells("D2").Style.Numberformat.Format)
         Assert.Equal({"Spectacles|350", "Care Plans|50"}, {2, 3}.Select(Function(r) sheets("Product Groups").Cells(r, 1).Value & "|" & sheets("Product Groups").Cells(r, 16).Value))
         Dim chart = CType(sheets("Sales Chart").Drawings.Single, Drawing.Chart.ExcelChart)
         Assert.Equal({"Monthly Sales", "ColumnClustered", "Month", "Sales", "Right"},

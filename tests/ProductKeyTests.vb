@@ -23,4 +23,16 @@ Public Class ProductKeyTests
         Assert.Contains("Please enter your product key.", messages(1))
         Assert.Contains("Your product key is invalid.", messages(2))
     End Sub
+
+    <Fact>
+    Public Sub MessageBoxKeepsTheWordAfterALineFeed()
+        Database.Load()
+        Dim shown As String = Nothing
+        Ui.Run(Sub() MessageBoxShow(Nothing, "Key refused." & vbLf & "A b"),
+               Sub(dialog) dialog.BeginInvoke(Sub()
+                                                  shown = CType(dialog, MyMessageBox).lblMessage.Text
+                                                  dialog.Close()
+                                              End Sub))
+        Assert.Equal("Key refused. " & vbLf & "A b " & vbLf, shown)
+    End Sub
 End Class

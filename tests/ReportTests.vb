@@ -91,8 +91,9 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub CsvReportWritesItsFileInTheCsvPathWithoutOrderByAndHighlight()
+    Public Sub CsvReportWritesItsFileInTheCsvPathWithoutOrderByAndHighlightQuotingValuesWithCommas()
         Database.Load()
+        Database.Execute("UPDATE Branch SET BranchName = 'Bath, Avon' WHERE BranchID = 1")
         Dim file = "/tmp/ManagementReports.Tests/CSV/Sales Export_MAR26.csv"
         IO.File.Delete(file)
         Dim messages = Ui.Run(Sub()
@@ -103,7 +104,7 @@ Public Class ReportTests
                                   main.btnRun.PerformClick()
                               End Sub)
         Assert.Equal({"CSV files generated in /tmp/ManagementReports.Tests/CSV\"}, messages)
-        Assert.Equal({"BranchName,ProductGroup,Sales", "Bath,Care Plans,15.00", "Bath,Spectacles,270.00", "Bristol,Care Plans,35.00",
+        Assert.Equal({"BranchName,ProductGroup,Sales", """Bath, Avon"",Care Plans,15.00", """Bath, Avon"",Spectacles,270.00", "Bristol,Care Plans,35.00",
                       "Bristol,Spectacles,80.00"}, IO.File.ReadAllLines(file))
     End Sub
 
@@ -115,8 +116,9 @@ Public Class ReportTests
                    Assert.Equal("|March||Bath||Bristol||Group Totals||Clinics||Sales per Clinic|", Cells(grid)(1))
                    Assert.Equal("|Mon|2|£150.00||£80.00||£230.00||1.5||£153.33|", Cells(grid)(4))
                    Assert.Equal("|WEEK||£165.00||£115.00||£280.00||2.5||£112.00|", Cells(grid)(10))
-                   Assert.Equal("|Month Total|12|£285.00||£115.00||£400.00||2.5||£160.00|", Cells(grid)(14))
-                   Assert.Equal("|YTD|13|£500.00||£130.00||£630.00||3.5||£180.00|", Cells(grid)(15))
+                   Assert.Equal("|Thu|12|£0.00||£0.00||£0.00||0.0|||", Cells(grid)(14))
+                   Assert.Equal("|Month Total||£285.00||£115.00||£400.00||2.5||£160.00|", Cells(grid)(35))
+                   Assert.Equal("|YTD||£500.00||£130.00||£630.00||3.5||£180.00|", Cells(grid)(36))
                End Sub)
     End Sub
 

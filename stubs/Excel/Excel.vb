@@ -60,7 +60,10 @@ Namespace Microsoft.Office.Interop.Excel
             Package.SaveAs(New IO.FileInfo(CStr(fileName)))
         End Sub
 
-        Public Sub Close()
+        ''' <summary>
+        ''' Closes without saving; the callers pass False for saveChanges.
+        ''' </summary>
+        Public Sub Close(Optional saveChanges As Object = Nothing)
             Package.Dispose()
         End Sub
     End Class
