@@ -184,9 +184,6 @@ Public Class ReportMonthlySales
                                 currencySymbol = row("CurrencySymbol").ToString
                             End If
                             gridrow.Cells(clientbrch).Value = currencySymbol & FormatNumber(row("NetPrice").ToString, 2)
-                            If gridrow.Index > maxrow Then
-                                maxrow = gridrow.Index
-                            End If
                             Exit For
                         Else
                             ' Rows passed before the matching date get a zero if still empty, so

@@ -1165,11 +1165,9 @@ Public Class Reports
             For Each col In reportTable.Columns
                 If col.ColumnName <> "OrderBy" And col.ColumnName <> "Highlight" Then
                     ' A value holding a comma, quote or line break is quoted, its quotes doubled.
-                    If row.Item(col).ToString.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) > -1 Then
-                        csvLine &= """" & row.Item(col).ToString.Replace("""", """""") & ""","
-                    Else
-                        csvLine &= row.Item(col).ToString & ","
-                    End If
+                    Dim value As String = row.Item(col).ToString
+                    If value.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) > -1 Then value = """" & value.Replace("""", """""") & """"
+                    csvLine &= value & ","
                 End If
             Next
             csvLine = csvLine.TrimEnd(","c)
