@@ -30,7 +30,7 @@ Public Class ReportMonthlySales
     ''' <summary>
     ''' Builds the whole grid on load. Any failure shows a message and closes the form.
     ''' </summary>
-    Private Sub Viewer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ReportMonthlySales_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
 
             Dim sqlda As New SqlDataAdapter

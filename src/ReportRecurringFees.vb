@@ -7,14 +7,14 @@ Public Class ReportRecurringFees
     Private year As Integer
 #End Region
 
-#Region " Menu Toolbar Events "
+#Region " Form Events "
     Public Sub New(y As Integer)
         InitializeComponent()
         year = y
 
     End Sub
 
-    Private Sub Viewer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ReportRecurringFees_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             Dim da As New SqlDataAdapter
             Dim dt As New DataTable()

@@ -27,7 +27,7 @@ Public Class ReportYearComparison
     ''' <summary>
     ''' Builds both grids and the chart once, when the window opens.
     ''' </summary>
-    Private Sub Viewer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ReportYearComparison_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
             Dim year1 As Integer = yearFrom
@@ -871,8 +871,8 @@ Public Class ReportYearComparison
     End Sub
 
     ''' <summary>
-    ''' Builds a new Excel workbook from the grids as displayed, so it depends on Viewer_Load having
-    ''' filled them.
+    ''' Builds a new Excel workbook from the grids as displayed, so it depends on
+    ''' ReportYearComparison_Load having filled them.
     ''' </summary>
     Private Sub btnExport_Click(sender As Object, e As EventArgs) Handles btnExport.Click
         Dim excelapp As Excel.Application

@@ -135,7 +135,7 @@ Public Class Viewer
 
     End Sub
 
-    Private Sub Main_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Viewer_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         'If viewer form is closed, dispose of the remaining unused table
         relationshipsTable.Dispose()
     End Sub
