@@ -417,16 +417,16 @@ Module GlobalModule
 
 
     Public Function Nz(ByVal value As Object,
-       Optional ByVal mYDefault As Object = "") As Object
+       Optional ByVal myDefault As Object = "") As Object
 
         Try
             If value Is Nothing OrElse IsDBNull(value) OrElse value.ToString() = "" Then
-                Return mYDefault
+                Return myDefault
             Else
                 Return value
             End If
         Catch ex As Exception
-            Return mYDefault
+            Return myDefault
         End Try
 
     End Function

@@ -28,13 +28,13 @@ Public Class Maintenance
         Try
 
             '  Set up objects for reading data from the database.
-            Dim sqlDatadapter As New SqlDataAdapter
-            sqlDatadapter.SelectCommand = New SqlCommand
-            sqlDatadapter.SelectCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
+            Dim sqlDA As New SqlDataAdapter
+            sqlDA.SelectCommand = New SqlCommand
+            sqlDA.SelectCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
 
             '  Get the email reports.
-            sqlDatadapter.SelectCommand.CommandType = CommandType.Text
-            sqlDatadapter.SelectCommand.CommandText = "
+            sqlDA.SelectCommand.CommandType = CommandType.Text
+            sqlDA.SelectCommand.CommandText = "
                 SELECT 
 	                R.ReportID 
 	                ,R.UserFriendlyName 
@@ -47,22 +47,22 @@ Public Class Maintenance
                     AND R.Email = 1"
             ' The connection is opened once so all three Fill calls share it. Fill leaves an
             ' already open connection open.
-            sqlDatadapter.SelectCommand.Connection.Open()
-            sqlDatadapter.Fill(reportsTable)
+            sqlDA.SelectCommand.Connection.Open()
+            sqlDA.Fill(reportsTable)
 
             ' The same command is reused for both stored procedures by changing only its type and
             ' text.
-            sqlDatadapter.SelectCommand.CommandType = CommandType.StoredProcedure
-            sqlDatadapter.SelectCommand.CommandText = "GetUserAccounts"
-            sqlDatadapter.Fill(userAccountsTable)
+            sqlDA.SelectCommand.CommandType = CommandType.StoredProcedure
+            sqlDA.SelectCommand.CommandText = "GetUserAccounts"
+            sqlDA.Fill(userAccountsTable)
 
-            sqlDatadapter.SelectCommand.CommandText = "GetBranches"
-            sqlDatadapter.Fill(branchesTable)
+            sqlDA.SelectCommand.CommandText = "GetBranches"
+            sqlDA.Fill(branchesTable)
 
-            sqlDatadapter.SelectCommand.Connection.Close()
+            sqlDA.SelectCommand.Connection.Close()
 
             '  Dispose of the data adapter.
-            sqlDatadapter.Dispose()
+            sqlDA.Dispose()
 
             '  Set the reports down.
             cmbReport.DataSource = reportsTable
@@ -161,19 +161,19 @@ Public Class Maintenance
             doUpdate = False
 
             '  Set up objects for reading data from the database.
-            Dim sqlDatadapter As New SqlDataAdapter
+            Dim sqlDA As New SqlDataAdapter
             ' The grid is cleared and rebuilt from scratch, so it always mirrors the database
             ' after a change.
             Dim dataTable As New DataTable
-            sqlDatadapter.SelectCommand = New SqlCommand
-            sqlDatadapter.SelectCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
+            sqlDA.SelectCommand = New SqlCommand
+            sqlDA.SelectCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
 
             '  Get the email reports and recipients.
-            sqlDatadapter.SelectCommand.CommandType = CommandType.StoredProcedure
-            sqlDatadapter.SelectCommand.CommandText = "GetReportRecipients"
-            sqlDatadapter.SelectCommand.Connection.Open()
-            sqlDatadapter.Fill(dataTable)
-            sqlDatadapter.SelectCommand.Connection.Close()
+            sqlDA.SelectCommand.CommandType = CommandType.StoredProcedure
+            sqlDA.SelectCommand.CommandText = "GetReportRecipients"
+            sqlDA.SelectCommand.Connection.Open()
+            sqlDA.Fill(dataTable)
+            sqlDA.SelectCommand.Connection.Close()
 
             '  Clear down the existing data grid.
             dgvReportRecipients.Rows.Clear()
@@ -218,7 +218,7 @@ Public Class Maintenance
 
             '  Release the resources.
             dataTable.Dispose()
-            sqlDatadapter.Dispose()
+            sqlDA.Dispose()
 
             '  Enable updates.
             doUpdate = True
@@ -238,17 +238,17 @@ Public Class Maintenance
             doUpdate = False
 
             '  Set up objects for reading data from the database.
-            Dim sqlDatadapter As New SqlDataAdapter
+            Dim sqlDA As New SqlDataAdapter
             Dim dataTable As New DataTable
-            sqlDatadapter.SelectCommand = New SqlCommand
-            sqlDatadapter.SelectCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
+            sqlDA.SelectCommand = New SqlCommand
+            sqlDA.SelectCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
 
             '  Get the targets
-            sqlDatadapter.SelectCommand.CommandType = CommandType.StoredProcedure
-            sqlDatadapter.SelectCommand.CommandText = "GetTargets"
-            sqlDatadapter.SelectCommand.Connection.Open()
-            sqlDatadapter.Fill(dataTable)
-            sqlDatadapter.SelectCommand.Connection.Close()
+            sqlDA.SelectCommand.CommandType = CommandType.StoredProcedure
+            sqlDA.SelectCommand.CommandText = "GetTargets"
+            sqlDA.SelectCommand.Connection.Open()
+            sqlDA.Fill(dataTable)
+            sqlDA.SelectCommand.Connection.Close()
 
             '  Clear down the existing data grid.
             dgvTargets.Rows.Clear()
@@ -282,7 +282,7 @@ Public Class Maintenance
 
             '  Release the resources.
             dataTable.Dispose()
-            sqlDatadapter.Dispose()
+            sqlDA.Dispose()
 
             '  Enable updates.
             doUpdate = True
@@ -333,33 +333,33 @@ Public Class Maintenance
             If canAdd Then
 
                 '  Set up the objects to interact with the database.
-                Dim sqlCommand As New SqlDataAdapter
-                sqlCommand.InsertCommand = New SqlCommand
-                sqlCommand.InsertCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
-                sqlCommand.InsertCommand.CommandText = "CreateReportRecipient"
-                sqlCommand.InsertCommand.CommandType = CommandType.StoredProcedure
-                sqlCommand.InsertCommand.Connection.Open()
-                sqlCommand.InsertCommand.Parameters.AddWithValue("@ReportID", CInt(cmbReport.SelectedValue))
-                sqlCommand.InsertCommand.Parameters.AddWithValue("@UserAccountID", CInt(cmbUserAccount.SelectedValue))
-                sqlCommand.InsertCommand.Parameters.AddWithValue("@BranchID", CInt(cmbBranch.SelectedValue))
-                sqlCommand.InsertCommand.Parameters.AddWithValue("@NextSend", CDate(txtNextSendDate.Text))
+                Dim sqlDA As New SqlDataAdapter
+                sqlDA.InsertCommand = New SqlCommand
+                sqlDA.InsertCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
+                sqlDA.InsertCommand.CommandText = "CreateReportRecipient"
+                sqlDA.InsertCommand.CommandType = CommandType.StoredProcedure
+                sqlDA.InsertCommand.Connection.Open()
+                sqlDA.InsertCommand.Parameters.AddWithValue("@ReportID", CInt(cmbReport.SelectedValue))
+                sqlDA.InsertCommand.Parameters.AddWithValue("@UserAccountID", CInt(cmbUserAccount.SelectedValue))
+                sqlDA.InsertCommand.Parameters.AddWithValue("@BranchID", CInt(cmbBranch.SelectedValue))
+                sqlDA.InsertCommand.Parameters.AddWithValue("@NextSend", CDate(txtNextSendDate.Text))
                 ' Every Time is stored as 1 day with the EveryTime flag. The load code reads the
                 ' flag first and shows Every Time again.
                 If cmbIntervalType.Text = "Every Time" Then
-                    sqlCommand.InsertCommand.Parameters.AddWithValue("@Interval", 1)
-                    sqlCommand.InsertCommand.Parameters.AddWithValue("@IntervalType", "D")
-                    sqlCommand.InsertCommand.Parameters.AddWithValue("@EveryTime", True)
+                    sqlDA.InsertCommand.Parameters.AddWithValue("@Interval", 1)
+                    sqlDA.InsertCommand.Parameters.AddWithValue("@IntervalType", "D")
+                    sqlDA.InsertCommand.Parameters.AddWithValue("@EveryTime", True)
                 Else
-                    sqlCommand.InsertCommand.Parameters.AddWithValue("@Interval", CInt(txtInterval.Text))
+                    sqlDA.InsertCommand.Parameters.AddWithValue("@Interval", CInt(txtInterval.Text))
                     ' Days, Weeks and Months are stored as D, W and M.
-                    sqlCommand.InsertCommand.Parameters.AddWithValue("@IntervalType", cmbIntervalType.Text.Substring(0, 1))
-                    sqlCommand.InsertCommand.Parameters.AddWithValue("@EveryTime", False)
+                    sqlDA.InsertCommand.Parameters.AddWithValue("@IntervalType", cmbIntervalType.Text.Substring(0, 1))
+                    sqlDA.InsertCommand.Parameters.AddWithValue("@EveryTime", False)
                 End If
-                sqlCommand.InsertCommand.ExecuteNonQuery()
-                sqlCommand.InsertCommand.Connection.Close()
+                sqlDA.InsertCommand.ExecuteNonQuery()
+                sqlDA.InsertCommand.Connection.Close()
 
                 '  Dispose the resources.
-                sqlCommand.Dispose()
+                sqlDA.Dispose()
 
                 '  Reload.
                 LoadReportRecipients()
@@ -406,30 +406,30 @@ Public Class Maintenance
                 If canUpdate Then
 
                     '  Set up the objects to interact with the database.
-                    Dim sqlCommand As New SqlDataAdapter
-                    sqlCommand.UpdateCommand = New SqlCommand
-                    sqlCommand.UpdateCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
-                    sqlCommand.UpdateCommand.CommandText = "UpdateReportRecipient"
-                    sqlCommand.UpdateCommand.CommandType = CommandType.StoredProcedure
-                    sqlCommand.UpdateCommand.Connection.Open()
-                    sqlCommand.UpdateCommand.Parameters.AddWithValue("@ReportRecipientID", CInt(dgvReportRecipients.CurrentRow.Cells(0).Value))
-                    sqlCommand.UpdateCommand.Parameters.AddWithValue("@NextSend", CDate(dgvReportRecipients.CurrentRow.Cells(4).Value))
+                    Dim sqlDA As New SqlDataAdapter
+                    sqlDA.UpdateCommand = New SqlCommand
+                    sqlDA.UpdateCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
+                    sqlDA.UpdateCommand.CommandText = "UpdateReportRecipient"
+                    sqlDA.UpdateCommand.CommandType = CommandType.StoredProcedure
+                    sqlDA.UpdateCommand.Connection.Open()
+                    sqlDA.UpdateCommand.Parameters.AddWithValue("@ReportRecipientID", CInt(dgvReportRecipients.CurrentRow.Cells(0).Value))
+                    sqlDA.UpdateCommand.Parameters.AddWithValue("@NextSend", CDate(dgvReportRecipients.CurrentRow.Cells(4).Value))
                     ' Choosing Every Time in the grid saves interval 1 of type D, whatever is in
                     ' the interval cell.
                     If dgvReportRecipients.CurrentRow.Cells(6).Value.ToString = "Every Time" Then
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@Interval", 1)
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@IntervalType", "D")
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@EveryTime", True)
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@Interval", 1)
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@IntervalType", "D")
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@EveryTime", True)
                     Else
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@Interval", CInt(dgvReportRecipients.CurrentRow.Cells(5).Value))
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@IntervalType", dgvReportRecipients.CurrentRow.Cells(6).Value.ToString.Substring(0, 1))
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@EveryTime", False)
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@Interval", CInt(dgvReportRecipients.CurrentRow.Cells(5).Value))
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@IntervalType", dgvReportRecipients.CurrentRow.Cells(6).Value.ToString.Substring(0, 1))
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@EveryTime", False)
                     End If
-                    sqlCommand.UpdateCommand.ExecuteNonQuery()
-                    sqlCommand.UpdateCommand.Connection.Close()
+                    sqlDA.UpdateCommand.ExecuteNonQuery()
+                    sqlDA.UpdateCommand.Connection.Close()
 
                     '  Dispose the resources.
-                    sqlCommand.Dispose()
+                    sqlDA.Dispose()
 
                 End If
 
@@ -465,28 +465,28 @@ Public Class Maintenance
                 If canUpdate Then
 
                     '  Set up the objects to interact with the database.
-                    Dim sqlCommand As New SqlDataAdapter
-                    sqlCommand.UpdateCommand = New SqlCommand
-                    sqlCommand.UpdateCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
-                    sqlCommand.UpdateCommand.CommandText = "UpdateTarget"
-                    sqlCommand.UpdateCommand.CommandType = CommandType.StoredProcedure
-                    sqlCommand.UpdateCommand.Connection.Open()
-                    sqlCommand.UpdateCommand.Parameters.AddWithValue("@TargetID", CInt(dgvTargets.CurrentRow.Cells(0).Value))
+                    Dim sqlDA As New SqlDataAdapter
+                    sqlDA.UpdateCommand = New SqlCommand
+                    sqlDA.UpdateCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
+                    sqlDA.UpdateCommand.CommandText = "UpdateTarget"
+                    sqlDA.UpdateCommand.CommandType = CommandType.StoredProcedure
+                    sqlDA.UpdateCommand.Connection.Open()
+                    sqlDA.UpdateCommand.Parameters.AddWithValue("@TargetID", CInt(dgvTargets.CurrentRow.Cells(0).Value))
                     ' The hidden colMoney flag decides which amount column is written; the other
                     ' is set to null.
                     If dgvTargets.CurrentRow.Cells(4).Value Then
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@AmountMoney", CDec(dgvTargets.CurrentRow.Cells(3).Value.ToString.Replace("£", "")))
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@AmountInt", DBNull.Value)
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@AmountMoney", CDec(dgvTargets.CurrentRow.Cells(3).Value.ToString.Replace("£", "")))
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@AmountInt", DBNull.Value)
                     Else
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@AmountMoney", DBNull.Value)
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@AmountMoney", DBNull.Value)
                         ' CInt rounds decimals, e.g. "12.6" is saved as 13.
-                        sqlCommand.UpdateCommand.Parameters.AddWithValue("@AmountInt", CInt(dgvTargets.CurrentRow.Cells(3).Value.ToString.Replace("£", "")))
+                        sqlDA.UpdateCommand.Parameters.AddWithValue("@AmountInt", CInt(dgvTargets.CurrentRow.Cells(3).Value.ToString.Replace("£", "")))
                     End If
-                    sqlCommand.UpdateCommand.ExecuteNonQuery()
-                    sqlCommand.UpdateCommand.Connection.Close()
+                    sqlDA.UpdateCommand.ExecuteNonQuery()
+                    sqlDA.UpdateCommand.Connection.Close()
 
                     '  Dispose the resources.
-                    sqlCommand.Dispose()
+                    sqlDA.Dispose()
 
                 End If
 
@@ -521,18 +521,18 @@ Public Class Maintenance
         Try
 
             '  Set up the objects to interact with the database.
-            Dim sqlCommand As New SqlDataAdapter
-            sqlCommand.DeleteCommand = New SqlCommand
-            sqlCommand.DeleteCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
-            sqlCommand.DeleteCommand.CommandText = "DeleteReportRecipient"
-            sqlCommand.DeleteCommand.CommandType = CommandType.StoredProcedure
-            sqlCommand.DeleteCommand.Connection.Open()
-            sqlCommand.DeleteCommand.Parameters.AddWithValue("@ReportRecipientID", CInt(dgvReportRecipients.CurrentRow.Cells(0).Value))
-            sqlCommand.DeleteCommand.ExecuteNonQuery()
-            sqlCommand.DeleteCommand.Connection.Close()
+            Dim sqlDA As New SqlDataAdapter
+            sqlDA.DeleteCommand = New SqlCommand
+            sqlDA.DeleteCommand.Connection = New SqlConnection(My.Settings.IClarityReportsConnectionString)
+            sqlDA.DeleteCommand.CommandText = "DeleteReportRecipient"
+            sqlDA.DeleteCommand.CommandType = CommandType.StoredProcedure
+            sqlDA.DeleteCommand.Connection.Open()
+            sqlDA.DeleteCommand.Parameters.AddWithValue("@ReportRecipientID", CInt(dgvReportRecipients.CurrentRow.Cells(0).Value))
+            sqlDA.DeleteCommand.ExecuteNonQuery()
+            sqlDA.DeleteCommand.Connection.Close()
 
             '  Dispose the resources.
-            sqlCommand.Dispose()
+            sqlDA.Dispose()
 
         Catch ex As Exception
             MessageBox.Show("An unexpected error occurred when attempting to delete an email report recipient. Please try again, or if the error persists, contact " & distributor & " for assistance." & vbLf & vbLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)

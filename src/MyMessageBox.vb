@@ -1,7 +1,7 @@
 Public Class MyMessageBox
 
-    Dim glDefaultButton As Integer = 1
-    Dim glUserNameFull As String
+    Dim defaultButton As Integer = 1
+    Dim userNameFull As String
 
     Private Sub btn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn4.Click, btn3.Click, btn2.Click, btn1.Click
         ' A "Contact" btn4 closes without its Tag, so a modal caller gets Cancel.
@@ -15,8 +15,8 @@ Public Class MyMessageBox
 
         InitializeComponent()
 
-        glDefaultButton = myDefaultButton
-        glUserNameFull = userNameFull
+        defaultButton = myDefaultButton
+        Me.userNameFull = userNameFull
 
     End Sub
 
@@ -28,13 +28,13 @@ Public Class MyMessageBox
 
         ' Falls back to btn1 when the requested button is hidden or the number is not 1 to 3, so
         ' btn4 is never the default.
-        If glDefaultButton = 1 And btn1.Visible = True Then
+        If defaultButton = 1 And btn1.Visible = True Then
             btn1.Select()
             Me.AcceptButton = btn1
-        ElseIf glDefaultButton = 2 And btn2.Visible = True Then
+        ElseIf defaultButton = 2 And btn2.Visible = True Then
             btn2.Select()
             Me.AcceptButton = btn2
-        ElseIf glDefaultButton = 3 And btn3.Visible = True Then
+        ElseIf defaultButton = 3 And btn3.Visible = True Then
             btn3.Select()
             Me.AcceptButton = btn3
         Else
@@ -50,7 +50,7 @@ Public Class MyMessageBox
 
         Try
 
-            Dim glMaxLineLength As Integer = 150 ' 150 is approx 1000 wide.
+            Dim maxLineLength As Integer = 150 ' 150 is approx 1000 wide.
 
             Dim lines() = lblMessage.Text.Split(" ")
             Dim stringLines As IList(Of String) = New List(Of String)
@@ -80,7 +80,7 @@ Public Class MyMessageBox
                 End If
 
                 ' Wraps before a word would push the line past 150 characters.
-                If (stringLines(lineCounter) & item).length > glMaxLineLength Or item = vbLf Then
+                If (stringLines(lineCounter) & item).length > maxLineLength Or item = vbLf Then
                     lineCounter += 1
                     stringLines.Add(String.Empty)
                 End If

@@ -159,7 +159,7 @@ Public Class ReportMonthlySales
             Next
 
             Dim prevbrch As String = ""
-            Dim clientbrch As Integer = 0
+            Dim branchColumn As Integer = 0
             ' The last day's row, so Month Total and YTD sit below the whole month.
             Dim maxrow As Integer = nbrdays + 2
             For Each row As DataRow In dt.Rows
@@ -170,7 +170,7 @@ Public Class ReportMonthlySales
                     For Each gridcol As DataGridViewColumn In dgvReport.Columns
                         If Not IsNothing(dgvReport.Rows(1).Cells(gridcol.Index).Value) Then
                             If dgvReport.Rows(1).Cells(gridcol.Index).Value.ToString = prevbrch Then
-                                clientbrch = gridcol.Index
+                                branchColumn = gridcol.Index
                                 Exit For
                             End If
                         End If
@@ -183,25 +183,25 @@ Public Class ReportMonthlySales
                             If currencySymbol = "" Then
                                 currencySymbol = row("CurrencySymbol").ToString
                             End If
-                            gridrow.Cells(clientbrch).Value = currencySymbol & FormatNumber(row("NetPrice").ToString, 2)
+                            gridrow.Cells(branchColumn).Value = currencySymbol & FormatNumber(row("NetPrice").ToString, 2)
                             Exit For
                         Else
                             ' Rows passed before the matching date get a zero if still empty, so
                             ' days without a sale show 0.00.
-                            If IsNothing(gridrow.Cells(clientbrch).Value) Then gridrow.Cells(clientbrch).Value = row("CurrencySymbol").ToString & "0.00"
+                            If IsNothing(gridrow.Cells(branchColumn).Value) Then gridrow.Cells(branchColumn).Value = row("CurrencySymbol").ToString & "0.00"
                         End If
                     End If
                 Next
             Next
 
             'Add the grand totals
-            clientbrch = 0
+            branchColumn = 0
             Dim grandtotal As Decimal = 0
             For Each b In branches
                 For Each gridcol As DataGridViewColumn In dgvReport.Columns
                     If Not IsNothing(dgvReport.Rows(1).Cells(gridcol.Index).Value) Then
                         If dgvReport.Rows(1).Cells(gridcol.Index).Value.ToString = b Then
-                            clientbrch = gridcol.Index
+                            branchColumn = gridcol.Index
                             Exit For
                         End If
                     End If
@@ -212,11 +212,11 @@ Public Class ReportMonthlySales
                         If gridrow.Cells(1).Value.ToString = "WEEK" Then
                             ' The running total resets at each WEEK row, so days after the last
                             ' Sunday of the month fall in no weekly total.
-                            gridrow.Cells(clientbrch).Value = currencySymbol & FormatNumber(grandtotal, 2)
-                            gridrow.Cells(clientbrch).Style.BackColor = Color.LightGray
+                            gridrow.Cells(branchColumn).Value = currencySymbol & FormatNumber(grandtotal, 2)
+                            gridrow.Cells(branchColumn).Style.BackColor = Color.LightGray
                             grandtotal = 0
                         Else
-                            If Not IsNothing(gridrow.Cells(clientbrch).Value) AndAlso IsNumeric(gridrow.Cells(clientbrch).Value.ToString.Replace(currencySymbol, "")) Then grandtotal += CDec(gridrow.Cells(clientbrch).Value.ToString.Replace(currencySymbol, ""))
+                            If Not IsNothing(gridrow.Cells(branchColumn).Value) AndAlso IsNumeric(gridrow.Cells(branchColumn).Value.ToString.Replace(currencySymbol, "")) Then grandtotal += CDec(gridrow.Cells(branchColumn).Value.ToString.Replace(currencySymbol, ""))
                         End If
                     End If
                 Next
@@ -370,7 +370,7 @@ Public Class ReportMonthlySales
 
                 Dim col As Integer
                 Dim row As Integer
-                Dim hidecount As Integer = 0
+                Dim lastHiddenColumn As Integer = 0
                 ' All header texts are empty, so sheet row 1 stays blank and grid row r lands on
                 ' sheet row r + 2.
                 For col = 0 To dgvReport.ColumnCount - 1
@@ -378,7 +378,7 @@ Public Class ReportMonthlySales
                         ws.Cells(1, col + 1).HorizontalAlignment = Excel.XlHAlign.xlHAlignLeft
                         ws.Cells(1, col + 1) = dgvReport.Columns(col).HeaderText
                     Else
-                        hidecount = col + 1
+                        lastHiddenColumn = col + 1
                     End If
                 Next
                 For row = 0 To dgvReport.RowCount - 1
@@ -393,7 +393,7 @@ Public Class ReportMonthlySales
                         End If
                     Next
                 Next
-                If hidecount > 0 Then ws.Range(ws.Cells(1, hidecount), ws.Cells(1, hidecount)).EntireColumn.Delete()
+                If lastHiddenColumn > 0 Then ws.Range(ws.Cells(1, lastHiddenColumn), ws.Cells(1, lastHiddenColumn)).EntireColumn.Delete()
 
                 ' After the loops col equals ColumnCount, so the range spans columns 1 to
                 ' ColumnCount.

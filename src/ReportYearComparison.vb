@@ -821,15 +821,15 @@ Public Class ReportYearComparison
             Next
 
             '********************** GRAPH STUFF **********************
-            Dim yAll As New ArrayList
+            Dim monthLabels As New ArrayList
             ' Only dgvReport1 feeds the chart. The Y value is its totals row with the symbol
             ' stripped, e.g. "1,500.50", and the X value is the header label.
-            Dim tAll As New ArrayList
+            Dim monthTotals As New ArrayList
             For Each column As DataGridViewColumn In dgvReport1.Columns
                 If column.Index > 0 Then
                     If Not IsNothing(dgvReport1.Rows(0).Cells(column.Index).Value) Then
-                        yAll.Add(dgvReport1.Rows(0).Cells(column.Index).Value.ToString)
-                        tAll.Add(dgvReport1.Rows(dgvReport1.RowCount - 1).Cells(column.Index).Value.ToString.Replace(currencySymbol, ""))
+                        monthLabels.Add(dgvReport1.Rows(0).Cells(column.Index).Value.ToString)
+                        monthTotals.Add(dgvReport1.Rows(dgvReport1.RowCount - 1).Cells(column.Index).Value.ToString.Replace(currencySymbol, ""))
                     End If
                 End If
             Next
@@ -845,8 +845,8 @@ Public Class ReportYearComparison
                     .XValueType = DataVisualization.Charting.ChartValueType.String
                     .IsValueShownAsLabel = True
                     .Points.Clear()
-                    For col = 0 To yAll.Count - 1
-                        .Points.AddXY(yAll(col), tAll(col))
+                    For col = 0 To monthLabels.Count - 1
+                        .Points.AddXY(monthLabels(col), monthTotals(col))
                     Next
                 End With
             End With
@@ -876,26 +876,26 @@ Public Class ReportYearComparison
     ''' </summary>
     Private Sub btnExport_Click(sender As Object, e As EventArgs) Handles btnExport.Click
         Dim excelapp As Excel.Application
-        Dim excelappworkbooks As Excel.Workbook
+        Dim excelWorkbook As Excel.Workbook
         Try
             Dim missing As Object = System.Reflection.Missing.Value
             excelapp = New Excel.Application
-            excelappworkbooks = excelapp.Workbooks.Add(missing)
+            excelWorkbook = excelapp.Workbooks.Add(missing)
 
             ' Repeated once so that a workbook created with one or two sheets ends up with at
             ' least three.
-            If excelappworkbooks.Sheets.Count < 3 Then
-                excelappworkbooks.Sheets.Add()
+            If excelWorkbook.Sheets.Count < 3 Then
+                excelWorkbook.Sheets.Add()
             End If
-            If excelappworkbooks.Sheets.Count < 3 Then
-                excelappworkbooks.Sheets.Add()
+            If excelWorkbook.Sheets.Count < 3 Then
+                excelWorkbook.Sheets.Add()
             End If
 
             ' Sheets are looked up by their default names, so this relies on the added sheets
             ' being named Sheet2 and Sheet3.
-            Dim shtBranches As Excel.Worksheet = excelappworkbooks.Sheets("Sheet1")
-            Dim shtProductGroups As Excel.Worksheet = excelappworkbooks.Sheets("Sheet2")
-            Dim shtChart As Excel.Worksheet = excelappworkbooks.Sheets("Sheet3")
+            Dim shtBranches As Excel.Worksheet = excelWorkbook.Sheets("Sheet1")
+            Dim shtProductGroups As Excel.Worksheet = excelWorkbook.Sheets("Sheet2")
+            Dim shtChart As Excel.Worksheet = excelWorkbook.Sheets("Sheet3")
             shtBranches.Name = "Branches"
             shtProductGroups.Name = "Product Groups"
             shtChart.Name = "Sales Chart"
@@ -992,15 +992,15 @@ Public Class ReportYearComparison
             sfdReport.FileName = Me.Text
             Dim saved As Boolean = False
             If sfdReport.ShowDialog = Windows.Forms.DialogResult.OK Then
-                excelappworkbooks.SaveAs(sfdReport.FileName)
+                excelWorkbook.SaveAs(sfdReport.FileName)
                 saved = True
             End If
             ' The workbook is closed and Excel quits whether or not the user saved.
-            excelappworkbooks.Close(False)
+            excelWorkbook.Close(False)
             excelapp.Quit()
 
             releaseObject(excelapp)
-            releaseObject(excelappworkbooks)
+            releaseObject(excelWorkbook)
             releaseObject(shtBranches)
             releaseObject(shtProductGroups)
             releaseObject(shtChart)
@@ -1011,9 +1011,9 @@ Public Class ReportYearComparison
             End If
         Catch ex As Exception
             ' An export that stops part way still closes its workbook unsaved and quits Excel.
-            If excelappworkbooks IsNot Nothing Then excelappworkbooks.Close(False)
+            If excelWorkbook IsNot Nothing Then excelWorkbook.Close(False)
             If excelapp IsNot Nothing Then excelapp.Quit()
-            releaseObject(excelapp) : releaseObject(excelappworkbooks)
+            releaseObject(excelapp) : releaseObject(excelWorkbook)
             MessageBox.Show("An unexpected error occurred when attempting to export the report. Please try again, or if the error persists, contact " & distributor & " for assistance." _
                             & vbLf & vbLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

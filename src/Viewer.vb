@@ -220,7 +220,7 @@ Public Class Viewer
 
                 'Set headings on spreadsheet (sets columns)
                 'If column is hidden/invisible, don't add for export. Track its position instead
-                Dim lastVisibleColumn As Integer = 0
+                Dim lastHiddenColumn As Integer = 0
                 For j = 0 To dgvReport.ColumnCount - 1
                     If dgvReport.Columns(j).Visible Then
                         ' Excel column j + 1 mirrors grid column j, so hidden columns leave an
@@ -230,7 +230,7 @@ Public Class Viewer
                         objSheet.Cells(1, j + 1).Interior.Color = Color.LightGray
                     Else
                         'Track position of the last invisible column so it can be deleted from the export
-                        lastVisibleColumn = j + 1
+                        lastHiddenColumn = j + 1
                     End If
                 Next
                 'Set rows/data on spreadsheet
@@ -259,7 +259,7 @@ Public Class Viewer
                     Next
                 Next
                 'Delete invisible columns from export
-                If lastVisibleColumn > 0 Then
+                If lastHiddenColumn > 0 Then
                     ' The deletion runs after all cells are written, because removing a column
                     ' shifts every later column left by one and would break the j + 1 mapping used
                     ' above. For the same reason the last hidden column goes first.
