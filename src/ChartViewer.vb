@@ -93,9 +93,8 @@ Public Class ChartViewer
     End Sub
 
     Private Function GetColumnColour(ByVal columnName As String) As Color
-        Dim c As New Color
         ' Columns with no colour row are drawn white.
-        c = Drawing.Color.FromArgb(255, 255, 255)
+        Dim c As Color = Drawing.Color.FromArgb(255, 255, 255)
 
         For Each row As DataRow In colourTable.Rows
             If row("ColumnName").ToString = columnName Then

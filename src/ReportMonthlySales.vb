@@ -107,12 +107,10 @@ Public Class ReportMonthlySales
             dgvReport.Rows(1).Cells(1).Value = New Date(2000, month, 1).ToString("MMMM")
             dgvReport.Rows(1).Cells(1).Style.BackColor = Color.LightBlue
             col = 3
-            Dim brch As String
             'Add the column headers
             For Each b In branches
                 'Label the branch headers
-                brch = b
-                dgvReport.Rows(1).Cells(col).Value = brch
+                dgvReport.Rows(1).Cells(col).Value = b
                 dgvReport.Rows(1).Cells(col).Style.BackColor = Color.LightBlue
                 col += 2
             Next
@@ -366,7 +364,7 @@ Public Class ReportMonthlySales
 
                 ap = New Excel.Application
                 wb = ap.Workbooks.Add(missing)
-                ws = CType(wb.Sheets("Sheet1"), Excel.Worksheet)
+                ws = wb.Sheets("Sheet1")
 
                 Dim col As Integer
                 Dim row As Integer

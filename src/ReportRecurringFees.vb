@@ -72,15 +72,13 @@ Public Class ReportRecurringFees
             Next
 
             Dim j As Integer = 0
-            Dim work As New Date
-            work = New Date(year, 1, 1)
+            Dim monthStart As New Date(year, 1, 1)
 
             ' Stepping by products + 1 lands on the first column of each month. With 3 products
             ' and 49 columns this visits 1, 5, ..., 45, which is 12 months.
             For i = 1 To dgvReport.ColumnCount - alProduct.Count Step (alProduct.Count + 1)
-                dgvReport.Rows(0).Cells(i).Value = Format(work, "MMM-yyyy")
-                j += 1
-                work = work.AddMonths(1)
+                dgvReport.Rows(0).Cells(i).Value = Format(monthStart, "MMM-yyyy")
+                monthStart = monthStart.AddMonths(1)
             Next
 
             i = 1
@@ -113,8 +111,7 @@ Public Class ReportRecurringFees
                     Next
 
                     ' Only the month is used; the year comes from the procedure's @Year filter.
-                    Dim dtc As Date = dr("TransDate")
-                    mm = dtc.Month
+                    mm = CDate(dr("TransDate")).Month
 
                     ' Find the mm-th column headed by this product: the first match is January,
                     ' and each earlier match counts one month down. Example with 3 products and a
@@ -208,9 +205,9 @@ Public Class ReportRecurringFees
         Try
             Dim oMissing As Object = System.Reflection.Missing.Value
 
-            oExcel = New Microsoft.Office.Interop.Excel.Application
+            oExcel = New Excel.Application
             oBook = oExcel.Workbooks.Add(oMissing)
-            oSheet = CType(oBook.Sheets("Sheet1"), Excel.Worksheet)
+            oSheet = oBook.Sheets("Sheet1")
 
             Dim i As Integer
             For i = 0 To dgvReport.ColumnCount - 1

@@ -152,9 +152,8 @@ Public Class Viewer
         '   of cells within a column as specified by the colourTable data
         'OUT - Colour enumerator object represnting background colour of given column
 
-        Dim colour As New Color
         'Set colour to white (in case of error)
-        colour = Color.FromArgb(255, 255, 255)
+        Dim colour As Color = Color.FromArgb(255, 255, 255)
         'Check if column has an entry in cell colour override table
         'Loop through rows in colourTable. When column header has a colour override entry in table, access and use that entry's RGB values
         For Each row As DataRow In colourTable.Rows
