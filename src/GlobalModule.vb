@@ -90,17 +90,16 @@ Module GlobalModule
         '              5 = Retry, Cancel
 
 
-        Dim defb As Integer
+        Dim defb As Integer = 1
         Dim res As Integer = 0
 
-        defb = 1
         If Not IsNothing(defaultButton) Then
             Select Case defaultButton
-                Case 1, 0
+                Case 1, MessageBoxDefaultButton.Button1
                     defb = 1
-                Case 2, 256
+                Case 2, MessageBoxDefaultButton.Button2
                     defb = 2
-                Case 3, 512
+                Case 3, MessageBoxDefaultButton.Button3
                     defb = 3
             End Select
 
@@ -196,15 +195,15 @@ Module GlobalModule
                     mb.btn1.Visible = True
                     If IsNumeric(Nz(mb.btn1.Tag, "").ToString) Then
                         Select Case mb.btn1.Tag
-                            Case 1 'Ok
+                            Case DialogResult.OK
                                 mb.btn1.Image = imgOk
-                            Case 2 ' cancel
+                            Case DialogResult.Cancel
                                 mb.btn1.Image = imgCancel
-                            Case 6 ' yes
+                            Case DialogResult.Yes
                                 mb.btn1.Image = imgOk
-                            Case 7 'no
+                            Case DialogResult.No
                                 mb.btn1.Image = imgCancel
-                            Case 4 'retry
+                            Case DialogResult.Retry
                                 mb.btn1.Image = imgRetry
 
                         End Select
@@ -216,15 +215,15 @@ Module GlobalModule
                     mb.btn2.Visible = True
                     If IsNumeric(Nz(mb.btn2.Tag, "").ToString) Then
                         Select Case mb.btn2.Tag
-                            Case 1 'Ok
+                            Case DialogResult.OK
                                 mb.btn2.Image = imgOk
-                            Case 2 ' cancel
+                            Case DialogResult.Cancel
                                 mb.btn2.Image = imgCancel
-                            Case 6 ' yes
+                            Case DialogResult.Yes
                                 mb.btn2.Image = imgOk
-                            Case 7 'no
+                            Case DialogResult.No
                                 mb.btn2.Image = imgDelete
-                            Case 4 'retry
+                            Case DialogResult.Retry
                                 mb.btn2.Image = imgRetry
 
                         End Select
@@ -238,15 +237,15 @@ Module GlobalModule
                     'Sets the image for known messages 
                     If IsNumeric(Nz(mb.btn3.Tag, "").ToString) Then
                         Select Case mb.btn3.Tag
-                            Case 1 'Ok
+                            Case DialogResult.OK
                                 mb.btn3.Image = imgOk
-                            Case 2 ' cancel
+                            Case DialogResult.Cancel
                                 mb.btn3.Image = imgCancel
-                            Case 6 ' yes
+                            Case DialogResult.Yes
                                 mb.btn3.Image = imgOk
-                            Case 7 'no
+                            Case DialogResult.No
                                 mb.btn3.Image = imgDelete
-                            Case 4 'retry
+                            Case DialogResult.Retry
                                 mb.btn3.Image = imgRetry
 
                         End Select
@@ -263,15 +262,15 @@ Module GlobalModule
                 'Sets the image for known messages 
                 If IsNumeric(Nz(mb.btn4.Tag, "").ToString) Then
                     Select Case CInt(mb.btn4.Tag)
-                        Case 1 'Ok
+                        Case DialogResult.OK
                             mb.btn4.Image = imgOk
-                        Case 2 ' cancel
+                        Case DialogResult.Cancel
                             mb.btn4.Image = imgCancel
-                        Case 6 ' yes
+                        Case DialogResult.Yes
                             mb.btn4.Image = imgOk
-                        Case 7 'no
+                        Case DialogResult.No
                             mb.btn4.Image = imgDelete
-                        Case 4 'retry
+                        Case DialogResult.Retry
                             mb.btn4.Image = imgRetry
 
                     End Select
@@ -280,17 +279,17 @@ Module GlobalModule
 
             'sets the Icon type according to the required message type  
             Select Case messageType
-                Case 1, 64
+                Case 1, MessageBoxIcon.Information
                     mb.pbMsgIcon.Image = imgInfo
                 Case 2
                     mb.pbMsgIcon.Image = imgChat
-                Case 3, 32
+                Case 3, MessageBoxIcon.Question
                     mb.pbMsgIcon.Image = imgQuestion
-                Case 4, 48
+                Case 4, MessageBoxIcon.Exclamation
                     mb.pbMsgIcon.Image = imgExclaim
                 Case 5
                     mb.pbMsgIcon.Image = imgSuccess
-                Case 16, 0
+                Case MessageBoxIcon.Error, MessageBoxIcon.None
                     mb.pbMsgIcon.Image = imgPuzzled
                     If Not mb.btn4.Visible Then
                         mb.btn4.AutoSize = True
@@ -338,8 +337,7 @@ Module GlobalModule
             End If
             result = mb.DialogResult
             Select Case result
-                Case 0
-                    '>> None
+                Case DialogResult.None
                     messageResult = MsgBoxResult.Cancel
                 Case Is = MsgBoxResult.Ok
                     '>> OK Pressed
@@ -394,23 +392,23 @@ Module GlobalModule
     Public Function GetFromText(buttonTxt As String) As Integer
         Select Case buttonTxt
             Case "None"
-                Return 0
+                Return DialogResult.None
             Case "OK"
-                Return 1
+                Return DialogResult.OK
             Case "Cancel"
-                Return 2
+                Return DialogResult.Cancel
             Case "Abort"
-                Return 3
+                Return DialogResult.Abort
             Case "Retry"
-                Return 4
+                Return DialogResult.Retry
             Case "Ignore"
-                Return 5
+                Return DialogResult.Ignore
             Case "Yes"
-                Return 6
+                Return DialogResult.Yes
             Case "No"
-                Return 7
+                Return DialogResult.No
             Case Else
-                Return 1
+                Return DialogResult.OK
         End Select
 
     End Function
