@@ -178,7 +178,7 @@ Public Class Maintenance
             '  Clear down the existing data grid.
             dgvReportRecipients.Rows.Clear()
 
-            '  If theere any results.
+            '  If there are any results.
             If dataTable.Rows.Count > 0 Then
 
                 '  Begin adding each of the results.
@@ -253,7 +253,7 @@ Public Class Maintenance
             '  Clear down the existing data grid.
             dgvTargets.Rows.Clear()
 
-            '  If theere any results.
+            '  If there are any results.
             If dataTable.Rows.Count > 0 Then
 
                 '  Begin adding each of the results.

@@ -150,7 +150,7 @@ Public Class Viewer
         'This function retrieves the background colour of the given column
         'Column colours are retrieved from the colourTable data held within the sub-form, and define the background highlight
         '   of cells within a column as specified by the colourTable data
-        'OUT - Colour enumerator object represnting background colour of given column
+        'OUT - Colour enumerator object representing background colour of given column
 
         'Set colour to white (in case of error)
         Dim colour As Color = Color.FromArgb(255, 255, 255)
