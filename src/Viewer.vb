@@ -218,8 +218,7 @@ Public Class Viewer
                 objSheet = objBook.Sheets("Sheet1")
 
                 'Set headings on spreadsheet (sets columns)
-                'If column is hidden/invisible, don't add for export. Track its position instead
-                Dim lastHiddenColumn As Integer = 0
+                'If column is hidden/invisible, don't add for export
                 For j = 0 To dgvReport.ColumnCount - 1
                     If dgvReport.Columns(j).Visible Then
                         ' Excel column j + 1 mirrors grid column j, so hidden columns leave an
@@ -227,9 +226,6 @@ Public Class Viewer
                         objSheet.Cells(1, j + 1).HorizontalAlignment = Excel.XlHAlign.xlHAlignLeft
                         objSheet.Cells(1, j + 1) = dgvReport.Columns(j).HeaderText
                         objSheet.Cells(1, j + 1).Interior.Color = Color.LightGray
-                    Else
-                        'Track position of the last invisible column so it can be deleted from the export
-                        lastHiddenColumn = j + 1
                     End If
                 Next
                 'Set rows/data on spreadsheet
@@ -258,15 +254,13 @@ Public Class Viewer
                     Next
                 Next
                 'Delete invisible columns from export
-                If lastHiddenColumn > 0 Then
-                    ' The deletion runs after all cells are written, because removing a column
-                    ' shifts every later column left by one and would break the j + 1 mapping used
-                    ' above. For the same reason the last hidden column goes first.
-                    For Each hidden In dgvReport.Columns.Cast(Of DataGridViewColumn).Where(Function(c) Not c.Visible).Reverse()
-                        objSheet.Range(objSheet.Cells(1, hidden.Index + 1), objSheet.Cells(1, hidden.Index + 1)).
-                            EntireColumn.Delete()
-                    Next
-                End If
+                ' The deletion runs after all cells are written, because removing a column shifts
+                ' every later column left by one and would break the j + 1 mapping used above. For
+                ' the same reason the last hidden column goes first.
+                For Each hidden In dgvReport.Columns.Cast(Of DataGridViewColumn).Where(Function(c) Not c.Visible).Reverse()
+                    objSheet.Range(objSheet.Cells(1, hidden.Index + 1), objSheet.Cells(1, hidden.Index + 1)).
+                        EntireColumn.Delete()
+                Next
                 'Resize columns to size with text
                 objSheet.Range(objSheet.Cells(1, 1), objSheet.Cells(1, j)).EntireColumn.AutoFit()
 
